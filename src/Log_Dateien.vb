@@ -76,8 +76,15 @@ Module Log_Dateien
 
     End Function
 
-    Public Function zeilen_umbruch_protocol(ByVal a As String, ByVal ab() As String, ByVal abc As String, ByVal rr As Integer)
-
+    Public Function zeilen_umbruch_protocol(ByVal a As String, ByVal ab() As String, ByVal abc As String, ByRef rr As Integer)
+        ' One line of ab per ";"-separated entry of a, at most 100; rr gets the number of lines.
+        rr = 0
+        For Each eintrag As String In Split(a, ";")
+            If eintrag <> "" And rr < 100 Then
+                ab(rr) = eintrag
+                rr = rr + 1
+            End If
+        Next
     End Function
 
     ''' <summary>
