@@ -532,7 +532,8 @@ ende:
             Else
                 Try
 
-                    Serial_Comport.Read(read_bytes, 0, number_of_receiving_bytes)
+                    ' A command without reply reads nothing: Mono's Read waits for data even when 0 bytes are asked.
+                    If number_of_receiving_bytes > 0 Then Serial_Comport.Read(read_bytes, 0, number_of_receiving_bytes)
                     Dim y As Integer = 0
                     If number_of_receiving_bytes <= 4 Then
                         Communication_protocoll &= ";" & vbNewLine & DateTime.Now.ToString("mm:ss:fff") & " " & "Receive:  "

@@ -28,8 +28,8 @@ Module Device
     End Function
 
     Sub Main(ByVal args() As String)
-        eingang = New IO.FileStream(args(0), IO.FileMode.Open, IO.FileAccess.Read)
-        ausgang = New IO.FileStream(args(0), IO.FileMode.Open, IO.FileAccess.Write)
+        eingang = New IO.FileStream(args(0), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+        ausgang = New IO.FileStream(args(0), IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
         For Each zeile As String In IO.File.ReadAllLines(args(1))
             Dim felder() As String = zeile.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             If felder.Length = 2 Then tabelle(CInt(felder(0))) = CInt(felder(1))
@@ -110,11 +110,13 @@ Module Device
         Dim crc As Integer = crc16(frame, laenge - 2)
         Dim gut As Boolean = frame(0) = bus_adresse And frame(laenge - 2) = (crc And 255) And frame(laenge - 1) = (crc >> 8)
         If gut And command = 3 Then
-            Dim ziel As Integer = frame(3) + frame(4) * 256
+            ' The target counts program memory units, two for every three payload bytes, so the
+            ' 1536 bytes of a block fill the 1024 units up to the next block's target.
+            Dim ziel As Integer = ((frame(3) + frame(4) * 256) \ 2) * 3
             Array.Copy(frame, 6, image, ziel, 1536)
             image_anfang = Math.Min(image_anfang, ziel)
             image_ende = Math.Max(image_ende, ziel + 1536)
-            Console.WriteLine("block at " & ziel)
+            Console.WriteLine("block at " & (frame(3) + frame(4) * 256))
         End If
         If gut And command = 8 And image_ende > image_anfang Then
             Dim bild(image_ende - image_anfang - 1) As Byte
