@@ -57,7 +57,7 @@ Public Class Form_main
     Friend WithEvents Button37 As New Button
     Friend WithEvents Button38 As New Button
     Friend WithEvents PrintDocument1 As New Printing.PrintDocument
-    Friend WithEvents PrintPreviewDialog1 As New PrintPreviewDialog
+    Friend WithEvents PrintPreviewDialog1 As New PrintPreviewDialog With {.Size = New Size(640, 860)}
 
     Public Sub New()
         Text = "CYMERO"

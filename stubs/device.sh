@@ -15,6 +15,7 @@ dir=$(mktemp -d)
 socat pty,raw,echo=0,link="$dir/port" pty,raw,echo=0,link="$dir/device" &
 socat_pid=$!
 trap 'kill $socat_pid $device_pid 2>/dev/null; rm -rf "$dir"' EXIT
+trap exit TERM INT
 while [ ! -e "$dir/device" ] || [ ! -e "$dir/port" ]; do sleep 0.1; done
 mono "$here/bin/Device.exe" "$dir/device" "$table" "$address" "$image" &
 device_pid=$!
