@@ -77,6 +77,7 @@ Public Class Form_main
         NumericUpDown_startblock.Maximum = 19
         Button_Start_bootloading_mit_MXI.Text = If(Button_Start_bootloading_mit_MXI_text, "Start bootloading")
         Button_Stop_Bootloading.Text = If(Button_Stop_Bootloading_text, "Stop bootloading")
+        Button_Stop_Bootloading.Enabled = False
         Label_bootload_status.Size = New Size(700, 120)
         Timer_bootload.Interval = 300
         seite("Bootloading", Button_load_bootloader_files, TextBox_enc_file, Nothing,
@@ -204,6 +205,7 @@ Public Class Form_main
         Dim enc_datei As String = TextBox_enc_file.Text
         startblock = NumericUpDown_startblock.Value
         Button_Start_bootloading_mit_MXI.Enabled = False
+        Button_Stop_Bootloading.Enabled = True
         bootload_thread = New Threading.Thread(Sub() bootload_ergebnis = bootloading_mit_log(adresse, enc_datei))
         bootload_thread.Start()
         Timer_bootload.Start()
@@ -219,6 +221,7 @@ Public Class Form_main
         Timer_bootload.Stop()
         Label_bootload_status.Text = bootload_status_of_all_text
         Button_Start_bootloading_mit_MXI.Enabled = True
+        Button_Stop_Bootloading.Enabled = False
         If bootload_ergebnis <> 0 Then Message_function(bootload_ergebnis, "", number)
     End Sub
 
