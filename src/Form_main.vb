@@ -390,10 +390,15 @@ Public Class Form_main
     Private Sub Button38_Click(sender As Object, e As EventArgs) Handles Button38.Click
         print_texte_übernehmen()
         PrintDocument1.PrinterSettings.PrinterName = ComboBox_printer.Text
+        PrintDocument1.PrintController = New Printing.StandardPrintController 'Mono leaves the preview's controller on the document after the preview
         PrintDocument1.Print()
     End Sub
 
     Private Sub PrintDocument1_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        If Not PrintDocument1.PrintController.IsPreview Then 'Mono's printer output places text in points whatever the page unit (the preview does not); Point scaled by 0.72 is the default 1/100 inch for text and lines alike
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            e.Graphics.ScaleTransform(0.72F, 0.72F)
+        End If
         print_function(e.Graphics, e.MarginBounds)
     End Sub
 
