@@ -1,9 +1,10 @@
 Module Bootloader
     ''' <summary>
-    ''' Holds at most 101 log entries (index 0 to 100). Each attempt adds one and boottextzähler is
-    ''' never reset in this module, so long retry runs can reach the end of the array.
+    ''' Holds every log entry of one run. Each attempt adds one: at most 99 for the start, for each
+    ''' of the 20 blocks and for the reset (49 missing, 49 wrong and the last answer), plus one
+    ''' cancel entry, so 22 * 99 + 1 = 2179 (index 0 to 2178). The caller resets boottextzähler.
     ''' </summary>
-    Public Ausgabe_text_bootloading_field(0 To 100) As String
+    Public Ausgabe_text_bootloading_field(0 To 2178) As String
     Public boottextzähler As Integer = 0
     ''' <summary>
     ''' Runs one complete firmware load and returns 0 on success, otherwise a failure code: 10 when
@@ -278,7 +279,7 @@ ResetInit:
             boottextzähler = boottextzähler + 1
 
         Else
-            If Ack(0) = mppt33_adress Or Ack(1) = 122 Or Ack(2) = 8 Or Ack(3) = 2 Then
+            If Ack(0) = mppt33_adress And Ack(1) = 122 And Ack(2) = 8 And Ack(3) = 2 Then
                 Reset_Sequention_Completed = True
                 Ausgabe_text_bootloading_field(boottextzähler) = Date.Now & " " & "Reset Sequ., , ACK ANSWER: " & zweistellig_anzeigen(Hex(Ack(0))) & " " & zweistellig_anzeigen(Hex(Ack(1))) & " " & zweistellig_anzeigen(Hex(Ack(2))) & " " & zweistellig_anzeigen(Hex(Ack(3))) & " " & zweistellig_anzeigen(Hex(Ack(4))) & " " & zweistellig_anzeigen(Hex(Ack(5))) & " --> ACK OK, (Code 0007);"
                 boottextzähler = boottextzähler + 1

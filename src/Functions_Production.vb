@@ -341,8 +341,9 @@ Module Functions_Production
             all_ok_bits(14) = CByte(status_byte_antwort_value_bin2(6))
             all_ok_bits(15) = CByte(status_byte_antwort_value_bin2(7))
 
-            ' The final Successfully is True only when all sixteen bits are zero.
-            If all_ok_bits(0) = 0 And all_ok_bits(1) = 0 And all_ok_bits(2) = 0 And all_ok_bits(3) = 0 And all_ok_bits(4) = 0 And all_ok_bits(5) = 0 And all_ok_bits(6) = 0 And all_ok_bits(7) = 0 And all_ok_bits(8) = 0 And all_ok_bits(9) = 0 And all_ok_bits(10) = 0 And all_ok_bits(11) = 0 And all_ok_bits(12) = 0 And all_ok_bits(13) = 0 And all_ok_bits(14) = 0 And all_ok_bits(15) = 0 Then
+            ' The final Successfully is True only when the answer check above passed and all
+            ' sixteen bits are zero.
+            If Successfully And all_ok_bits(0) = 0 And all_ok_bits(1) = 0 And all_ok_bits(2) = 0 And all_ok_bits(3) = 0 And all_ok_bits(4) = 0 And all_ok_bits(5) = 0 And all_ok_bits(6) = 0 And all_ok_bits(7) = 0 And all_ok_bits(8) = 0 And all_ok_bits(9) = 0 And all_ok_bits(10) = 0 And all_ok_bits(11) = 0 And all_ok_bits(12) = 0 And all_ok_bits(13) = 0 And all_ok_bits(14) = 0 And all_ok_bits(15) = 0 Then
                 Successfully = True
             Else
                 Successfully = False

@@ -3,8 +3,7 @@ Module Functions_datalogger_auswertung
     ''' <summary>
     ''' Reads one 16-byte record; multi-byte fields are low byte first. The sulfation number is
     ''' bytes 4–5 divided by the day count in bytes 14–15, times 6.6. For example, 150 over 30 days
-    ''' gives 33, shown as "33%". A day count of zero makes this Double division return infinity or
-    ''' NaN rather than raise an exception.
+    ''' gives 33, shown as "33%". A day count of zero gives "00%".
     ''' </summary>
     Function datalogger_SOS_auswertung(ByVal datalogger_bytes_00 As Byte, _
                                   ByVal datalogger_bytes_01 As Byte, _
@@ -47,7 +46,11 @@ Module Functions_datalogger_auswertung
         datalogger_allgemein.SOS_03_reserved = datalogger_bytes_03
 
         'SOS from History - 3
-        datalogger_allgemein.SOS_04_sulfation_control_number = ((datalogger_bytes_05 * 256 + datalogger_bytes_04) / (datalogger_bytes_15 * 256 + datalogger_bytes_14) * 6.6).ToString("00") & "%"
+        If datalogger_bytes_15 * 256 + datalogger_bytes_14 > 0 Then
+            datalogger_allgemein.SOS_04_sulfation_control_number = ((datalogger_bytes_05 * 256 + datalogger_bytes_04) / (datalogger_bytes_15 * 256 + datalogger_bytes_14) * 6.6).ToString("00") & "%"
+        Else
+            datalogger_allgemein.SOS_04_sulfation_control_number = "00%"
+        End If
 
         'SOS from History - 4
         If LVRtime_result > 0 Then
@@ -319,9 +322,8 @@ Module Functions_datalogger_auswertung
         Dim fs As IO.FileStream
 
         i = 0
-        ' OpenOrCreate keeps the existing file length. Writing over a longer file leaves its old
-        ' tail after the new content.
-        fs = New System.IO.FileStream(Pfad_filename, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+        ' Create empties an existing file, so no old tail stays after the new content.
+        fs = New System.IO.FileStream(Pfad_filename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         st = New System.IO.StreamWriter(fs)
 
         st.WriteLine("CYMERO Data logger") 'aktuell 130329, 13:09
@@ -417,7 +419,7 @@ Module Functions_datalogger_auswertung
         Dim fs As IO.FileStream
 
         i = 0
-        fs = New System.IO.FileStream(Pfad_filename, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+        fs = New System.IO.FileStream(Pfad_filename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         st = New System.IO.StreamWriter(fs)
 
         st.WriteLine("CYMERO only Settings") 'aktuell 130329, 13:09

@@ -136,8 +136,8 @@ Module Interfacemodul
             ' taken as this command's echo or reply. This only happens when something is to be
             ' sent.
             If number_of_sending_bytes Then
-                Dim dummy(100) As Byte
                 Dim x As Integer = Serial_Comport.BytesToRead
+                Dim dummy(x) As Byte
 
                 Try
                     If x Then Serial_Comport.Read(dummy, 0, x)
@@ -355,8 +355,8 @@ ende:
             Dim zeit_timer_now As ULong = 0
 
             If number_of_sending_bytes Then
-                Dim dummy(100) As Byte
                 Dim x As Integer = Serial_Comport.BytesToRead
+                Dim dummy(x) As Byte
 
                 Try
                     If x Then Serial_Comport.Read(dummy, 0, x)

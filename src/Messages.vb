@@ -144,18 +144,20 @@ Module Messages
         ElseIf message_number = 101 Then
             MessageBox.Show(message_101 & message_number, headline_101, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
 
-        ElseIf message_number = 103 Then
+        ElseIf message_number = 102 Then
             MessageBox.Show(message_102 & message_number, headline_102, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-        ElseIf message_number = 104 Then
+        ElseIf message_number = 103 Then
             MessageBox.Show(message_103 & message_number, headline_103, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-        ElseIf message_number = 105 Then
+        ElseIf message_number = 104 Then
             MessageBox.Show(message_104 & message_number, headline_104, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-        ElseIf message_number = 106 Then
+        ElseIf message_number = 105 Then
             MessageBox.Show(message_105 & message_number, headline_105, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-        ElseIf message_number = 107 Then
+        ElseIf message_number = 106 Then
             MessageBox.Show(message_106 & message_number, headline_106, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-        ElseIf message_number = 108 Then
+        ElseIf message_number = 107 Then
             MessageBox.Show(message_107 & message_number, headline_107, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
+        ElseIf message_number = 108 Then
+            MessageBox.Show(message_108 & message_number, headline_108, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
 
 
         ElseIf message_number = 120 Then
@@ -228,7 +230,7 @@ Module Messages
 
         End If
 
-
+        Return message_number
     End Function
 
     ''' <summary>
@@ -260,6 +262,7 @@ Module Messages
                 message_number <> 38 And
                 message_number <> 39 And
                 message_number <> 40 And
+                (message_number < 50 Or message_number > 59) And
                 message_number <> 60 And
                 message_number <> 61 And
                 message_number <> 62 And
@@ -320,8 +323,8 @@ Module Messages
 
         ElseIf message_number >= 50 And message_number < 60 Then
 
-            ' Codes 50 to 59 are not in the exclusion list, so each shows the generic "message
-            ' number" box before this one. Codes 41 to 49 get only the generic box.
+            ' Codes 50 to 59 are in the exclusion list, so each shows only this box. Codes 41 to 49
+            ' get only the generic box.
             MessageBox.Show("Error: Load check" & message_number, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
 
         ElseIf message_number > 60 And message_number < 70 Then

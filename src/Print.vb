@@ -920,6 +920,9 @@ Module Print
 
 
         End If
+        ' pen_rot holds the first pen_blau, and pen_blau now holds dick2.
+        Times_New_Roman_10.Dispose() : Times_New_Roman_15.Dispose() : Times_New_Roman_20.Dispose()
+        a.Dispose() : SB.Dispose() : dick.Dispose() : dick2.Dispose() : pen_rot.Dispose()
     End Function
 
 End Module

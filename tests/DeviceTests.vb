@@ -98,23 +98,32 @@ Public Class DeviceTests
         Assert.Equal(1, send_serialnumber_function(werte, code))
     End Sub
 
-    <Fact>
-    Sub Firmware_is_bootloaded_and_logged()
-        Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+    ''' <summary>
+    ''' A firmware file in a new folder: 256 zero lines, then the random bytes daten, 16 a line.
+    ''' </summary>
+    Shared Function firmware(ByRef ordner As String, ByRef daten() As Byte) As String
+        ordner = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(ordner)
-        Dim logs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-        Assert.Equal("/tmp/cymero-tests-home", logs)
-        If IO.Directory.Exists(IO.Path.Combine(logs, "Ixsara")) Then IO.Directory.Delete(IO.Path.Combine(logs, "Ixsara"), True)
         Dim zufall As New Random(5)
-        Dim daten(16 * 2816 - 1) As Byte
+        ReDim daten(16 * 2816 - 1)
         zufall.NextBytes(daten)
         Dim zeilen As New List(Of String)
         For zeile As Integer = 1 To 3072
             Dim hex As String = If(zeile < 257, New String("0"c, 32), BitConverter.ToString(daten, (zeile - 257) * 16, 16).Replace("-", "").ToLower())
             zeilen.Add(":10" & (zeile Mod 10000).ToString("0000") & "00" & hex & "CC")
         Next
-        Dim enc As String = IO.Path.Combine(ordner, "firmware.enc")
-        IO.File.WriteAllLines(enc, zeilen)
+        firmware = IO.Path.Combine(ordner, "firmware.enc")
+        IO.File.WriteAllLines(firmware, zeilen)
+    End Function
+
+    <Fact>
+    Sub Firmware_is_bootloaded_and_logged()
+        Dim logs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Assert.Equal("/tmp/cymero-tests-home", logs)
+        If IO.Directory.Exists(IO.Path.Combine(logs, "Ixsara")) Then IO.Directory.Delete(IO.Path.Combine(logs, "Ixsara"), True)
+        Dim ordner As String = ""
+        Dim daten() As Byte = Nothing
+        Dim enc As String = firmware(ordner, daten)
         Dim erwartet As New List(Of Byte)
         For i As Integer = 17 * 2048 To 20 * 2048 - 1
             If i Mod 4 <> 3 Then erwartet.Add(daten(i))
@@ -132,6 +141,76 @@ Public Class DeviceTests
         Assert.Contains("Start Sequ., ACK ANSWER: 15 7A 09 02", log)
         Assert.Contains("Block: 2 , ACK ANSWER: 15 7A 03 02", log)
         Assert.Contains("Reset Sequ., , ACK ANSWER: 15 7A 08 02", log)
+    End Sub
+
+    <Fact>
+    Sub Bootload_takes_only_a_full_reset_answer_and_keeps_every_retry()
+        Dim ordner As String = ""
+        Dim enc As String = firmware(ordner, Nothing)
+        Dim socat As Process = Process.Start("socat", "pty,raw,echo=0,link=" & ordner & "/port pty,raw,echo=0,link=" & ordner & "/device")
+        While Not (IO.File.Exists(ordner & "/port") And IO.File.Exists(ordner & "/device"))
+            Threading.Thread.Sleep(100)
+        End While
+        ' The device end: 49 refused start answers, 2 refused block answers, and reset answers in
+        ' which only the address is right.
+        Dim eingang As New IO.FileStream(ordner & "/device", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+        Dim ausgang As New IO.FileStream(ordner & "/device", IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
+        Dim gerät As New Threading.Thread(Sub()
+                                              Dim gezählt(9) As Integer
+                                              Dim frame(1543) As Byte
+                                              Dim lesen = Function(von As Integer, bis As Integer) As Boolean
+                                                              While von < bis
+                                                                  Dim neu As Integer = eingang.Read(frame, von, bis - von)
+                                                                  If neu <= 0 Then Return False
+                                                                  von += neu
+                                                              End While
+                                                              Return True
+                                                          End Function
+                                              Try
+                                                  While lesen(0, 1)
+                                                      ' Anything but the address, such as the mode byte, starts no frame.
+                                                      If frame(0) <> 21 OrElse Not lesen(1, 3) OrElse Not lesen(3, If(frame(2) = 3, 1544, 5)) Then Continue While
+                                                      Dim command As Byte = frame(2)
+                                                      Dim status As Byte = If(gezählt(command) < If(command = 9, 49, 2), 1, 2)
+                                                      gezählt(command) += 1
+                                                      Dim antwort() As Byte = If(command = 8, New Byte() {21, 0, 0, 0, 0, 0}, New Byte() {21, 122, command, status, 0, 0})
+                                                      ausgang.Write(antwort, 0, 6)
+                                                      ausgang.Flush()
+                                                  End While
+                                              Catch ende As IO.IOException
+                                              End Try
+                                          End Sub)
+        gerät.Start()
+        interface_port = ordner & "/port"
+        startblock = 19
+        Assert.Equal(13, Form_main.bootloading_mit_log(21, enc))
+        Assert.Equal(49 + 1 + 2 + 1 + 50, boottextzähler)
+        Assert.EndsWith("15 00 00 00 00 00 --> ACK WRONG, (Code 0008) , RETRY: 50;", Ausgabe_text_bootloading)
+        socat.Kill()
+        gerät.Join()
+    End Sub
+
+    <Fact>
+    Sub Stale_bytes_before_a_command_are_dropped()
+        ' Two block 1 read frames whose 128 answer bytes nobody reads.
+        Dim unabgeholt() As Byte = {&H80, &HA5, &H81, 1, &H80, &HA5, &H81, 1}
+        Dim echo(11) As Byte
+        Dim antwort(11) As Byte
+        Dim start() As Byte = {16, 122, 9, 0, 0}
+        CRC16(start, 3, start(3), start(4))
+        Using New StandIn(status_tabelle)
+            MXI_mode("Slow Mode")
+            Serial_Comport.Write(unabgeholt, 0, 8)
+            Threading.Thread.Sleep(500)
+            Assert.Equal(0, interface_communication_cis(New Byte() {&HC0, &HA5, &H80, 64}, 4, echo, False, antwort, 4, False))
+            Assert.Equal(New Byte() {0, 64, 0, 0}, antwort.Take(4).ToArray())
+            ' The same again, then the mode byte for Bootload Mode.
+            Serial_Comport.Write(unabgeholt.Concat({CByte(98)}).ToArray(), 0, 9)
+            Threading.Thread.Sleep(500)
+            Assert.Equal(0, interface_communication_mcu_comport(start, 5, echo, False, antwort, 6, False))
+            Assert.Equal(New Byte() {16, 122, 9, 2}, antwort.Take(4).ToArray())
+            interface_close_comport()
+        End Using
     End Sub
 
 End Class
