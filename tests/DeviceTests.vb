@@ -179,15 +179,16 @@ Public Class DeviceTests
                                                   End While
                                               Catch ende As IO.IOException
                                               End Try
-                                          End Sub)
+                                          End Sub) With {.IsBackground = True}
         gerät.Start()
         interface_port = ordner & "/port"
         startblock = 19
-        Assert.Equal(13, Form_main.bootloading_mit_log(21, enc))
-        Assert.Equal(49 + 1 + 2 + 1 + 50, boottextzähler)
-        Assert.EndsWith("15 00 00 00 00 00 --> ACK WRONG, (Code 0008) , RETRY: 50;", Ausgabe_text_bootloading)
+        Dim ergebnis As Integer = Form_main.bootloading_mit_log(21, enc)
         socat.Kill()
         gerät.Join()
+        Assert.Equal(13, ergebnis)
+        Assert.Equal(49 + 1 + 2 + 1 + 50, boottextzähler)
+        Assert.EndsWith("15 00 00 00 00 00 --> ACK WRONG, (Code 0008) , RETRY: 50;", Ausgabe_text_bootloading)
     End Sub
 
     <Fact>
