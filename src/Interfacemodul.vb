@@ -7,7 +7,7 @@ Module Interfacemodul
     ''' The port is always closed again afterwards, so a probe never leaves it held.
     ''' </summary>
     Function port_schnell_öffnen(ByVal Portname As String) As Integer
-        Dim punkt As Integer = 0
+        Dim ergebnis As Integer = 0
 
         Try
             If Serial_Comport.IsOpen() = True Then Serial_Comport.Close()
@@ -15,7 +15,7 @@ Module Interfacemodul
             Serial_Comport.PortName = Portname
             Serial_Comport.Open()
         Catch
-            punkt = 1
+            ergebnis = 1
         End Try
 
         Try
@@ -24,12 +24,12 @@ Module Interfacemodul
 
         End Try
 
-        Return punkt
+        Return ergebnis
     End Function
 
     Function interface_open_comport(ByVal Portname As String)
 
-        Dim punkt As Object = 0
+        Dim ergebnis As Object = 0
         fortschrittsnummer += 1
 
         Try
@@ -52,7 +52,7 @@ Module Interfacemodul
             Serial_Comport.ReadBufferSize = 100000
 
         Catch
-            punkt = 1
+            ergebnis = 1
         End Try
 
         Try
@@ -61,17 +61,17 @@ Module Interfacemodul
 
         Catch
 
-            punkt = 1
+            ergebnis = 1
 
-            punkt = False
+            ergebnis = False
 
         End Try
 
         ' Whatever happened above, the result is 1 whenever the port is not open at this point.
         ' Callers test for 0 as success.
-        If Serial_Comport.IsOpen <> True Then punkt = 1
+        If Serial_Comport.IsOpen <> True Then ergebnis = 1
 
-        Return punkt
+        Return ergebnis
 
     End Function
 
@@ -122,12 +122,12 @@ Module Interfacemodul
     Function interface_communication_mcu_comport( _
             ByVal write_byte_all() As Byte, ByVal number_of_sending_bytes As Integer, ByRef echo_byte() As Byte, ByVal with_echo As Boolean, ByRef read_bytes() As Byte, ByVal number_of_receiving_bytes As Integer, count_progress As Boolean) As Integer
 
-        Dim punkt As Integer = 0
+        Dim ergebnis As Integer = 0
         echozeit = 3
         antwortzeit = 3
 
         If Serial_Comport.IsOpen() <> True Then
-            punkt = 2
+            ergebnis = 2
         Else
             Dim zeit_timer_start As ULong = 0
             Dim zeit_timer_now As ULong = 0
@@ -142,7 +142,7 @@ Module Interfacemodul
                 Try
                     If x Then Serial_Comport.Read(dummy, 0, x)
                 Catch
-                    punkt = 2
+                    ergebnis = 2
                 End Try
             End If
 
@@ -160,7 +160,7 @@ Module Interfacemodul
                     Serial_Comport.Write(puffer2, 0, 1)
 
                 Catch
-                    punkt = 2
+                    ergebnis = 2
                     GoTo ende
                 End Try
 
@@ -197,22 +197,22 @@ Module Interfacemodul
                         periode_time_echo_public = zeit_timer_echo / (10 ^ 7)
 
                         If communication_cancel = True Then
-                            punkt = 30
+                            ergebnis = 30
                             ' The flag is cleared as it is used, so the next call does not start
                             ' out cancelled.
                             communication_cancel = False
                             GoTo ende
                         End If
 
-                        echo_a = i_echo
+                        echo_i = i_echo
 
                     End While
 
                     If Serial_Comport.BytesToRead < 1 Then
-                        punkt = 2
-                        ' p01 marks an echo timeout and p02 a reply timeout, so the two cases can
-                        ' be told apart after a result of 2.
-                        p01 = True
+                        ergebnis = 2
+                        ' echo_timeout and antwort_timeout tell the two timeouts apart after a
+                        ' result of 2.
+                        echo_timeout = True
                         GoTo ende
                     Else
                         Try
@@ -220,7 +220,7 @@ Module Interfacemodul
                             Serial_Comport.Read(puffer3, 0, 1)
 
                         Catch
-                            punkt = 2
+                            ergebnis = 2
                             GoTo ende
                         End Try
 
@@ -279,7 +279,7 @@ Module Interfacemodul
                 periode_time_antwort_public = zeit_timer_antwort / (10 ^ 7)
                 '----------------------Cancel-Button ausgelöst
                 If communication_cancel = True Then
-                    punkt = 30
+                    ergebnis = 30
                     communication_cancel = False
                     GoTo ende
                 End If
@@ -308,8 +308,8 @@ Module Interfacemodul
             ' If number_of_receiving_bytes is 0, the loop never runs and Read asks for 0 bytes, so
             ' the call succeeds as soon as the send (and any echo) is done.
             If Serial_Comport.BytesToRead < number_of_receiving_bytes Then
-                punkt = 2
-                p02 = True
+                ergebnis = 2
+                antwort_timeout = True
             Else
                 Try
 
@@ -317,7 +317,7 @@ Module Interfacemodul
 
                 Catch
 
-                    punkt = 2
+                    ergebnis = 2
                     GoTo ende
                 End Try
 
@@ -330,7 +330,7 @@ Module Interfacemodul
 
 ende:
 
-        Return punkt
+        Return ergebnis
 
     End Function
 
@@ -344,12 +344,12 @@ ende:
            ByVal write_byte_all() As Byte, ByVal number_of_sending_bytes As Integer, ByRef echo_byte() As Byte, ByVal with_echo As Boolean, ByRef read_bytes() As Byte, ByVal number_of_receiving_bytes As Integer, count_progress As Boolean) As Integer
         ' A fixed 50 ms pause comes before every command.
         Thread.Sleep(50)
-        Dim punkt As Integer = 0
+        Dim ergebnis As Integer = 0
         echozeit = 3
         antwortzeit = 3
 
         If Serial_Comport.IsOpen() <> True Then
-            punkt = 2
+            ergebnis = 2
         Else
             Dim zeit_timer_start As ULong = 0
             Dim zeit_timer_now As ULong = 0
@@ -361,7 +361,7 @@ ende:
                 Try
                     If x Then Serial_Comport.Read(dummy, 0, x)
                 Catch
-                    punkt = 2
+                    ergebnis = 2
                 End Try
             End If
 
@@ -400,7 +400,7 @@ ende:
                 If number_of_sending_bytes > 16 Then Communication_protocoll &= ";  ......."
 
             Catch
-                punkt = 2
+                ergebnis = 2
                 GoTo ende
             End Try
 
@@ -433,18 +433,18 @@ ende:
                     periode_time_echo_public = zeit_timer_echo / (10 ^ 7)
 
                     If communication_cancel = True Then
-                        punkt = 30
+                        ergebnis = 30
                         communication_cancel = False
                         GoTo ende
                     End If
 
-                    echo_a = i_echo
+                    echo_i = i_echo
 
                 End While
 
                 If Serial_Comport.BytesToRead < 1 Then
-                    punkt = 2
-                    p01 = True
+                    ergebnis = 2
+                    echo_timeout = True
                     GoTo ende
                 Else
                     Try
@@ -452,7 +452,7 @@ ende:
                         Serial_Comport.Read(puffer3, 0, 1)
 
                     Catch
-                        punkt = 2
+                        ergebnis = 2
                         GoTo ende
                     End Try
 
@@ -505,7 +505,7 @@ ende:
                 periode_time_antwort_public = zeit_timer_antwort / (10 ^ 7)
                 '----------------------Cancel-Button ausgelöst
                 If communication_cancel = True Then
-                    punkt = 30
+                    ergebnis = 30
                     communication_cancel = False
                     GoTo ende
                 End If
@@ -527,8 +527,8 @@ ende:
             Debug.WriteLine(" ")
 
             If Serial_Comport.BytesToRead < number_of_receiving_bytes Then
-                punkt = 2
-                p02 = True
+                ergebnis = 2
+                antwort_timeout = True
             Else
                 Try
 
@@ -562,7 +562,7 @@ ende:
 
                 Catch
 
-                    punkt = 2
+                    ergebnis = 2
                     GoTo ende
                 End Try
 
@@ -574,7 +574,7 @@ ende:
 
 ende:
 
-        Return punkt
+        Return ergebnis
 
     End Function
 
@@ -601,14 +601,14 @@ ende:
 
         ' Der MXI-BUS wird initialisiert
 
-        Dim punkt As Integer = 0
+        Dim ergebnis As Integer = 0
 
-        punkt = interface_open_comport(interface_port)
+        ergebnis = interface_open_comport(interface_port)
         ' The value returned comes only from opening the port and from the DSR check. It does not
         ' come from the mode command below.
-        Dim rueckgabe = punkt
+        Dim rueckgabe = ergebnis
 
-        If punkt = 0 Then
+        If ergebnis = 0 Then
             comport_already_open = True
         Else
             comport_already_open = True

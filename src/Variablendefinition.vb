@@ -127,7 +127,7 @@ Module Variablendefinition
     Public periode_time_antwort_public As Long
 
     Public antwort_i As ULong
-    Public echo_a As ULong
+    Public echo_i As ULong
 
     Public Daten_Antwort As String
     Public Queuenumber As String
@@ -147,8 +147,8 @@ Module Variablendefinition
     Public echozeit As ULong = 10
     Public antwortzeit As ULong = 10
     Public fortschrittsnummer As Integer = 0
-    Public p01 As Boolean = False
-    Public p02 As Boolean = False
+    Public echo_timeout As Boolean = False
+    Public antwort_timeout As Boolean = False
     Public communication_cancel As Boolean = False
     ''' <summary>
     ''' Starts at 4800, while a new SerialPort defaults to 9600. This value only takes effect once
