@@ -340,7 +340,7 @@ Bootloading_exit:
         For m = 0 To (mNum - 1)
             CRCTEMP = CRCWORD
             CRCWORD = CRCTEMP Xor MB_aray(m)
-            For i = 0 To (0 + 7) Step +1
+            For i = 0 To 7
                 If (CRCWORD And &H1) <> 0 Then
                     CRCWORD = (CRCWORD >> 1) Xor &HA001
                 Else
@@ -409,7 +409,7 @@ Bootloading_exit:
         If (b = "e") Then dezwert2 = 14
         If (b = "f") Then dezwert2 = 15
 
-        Return Convert.ToByte(dezwert1 * 16 + dezwert2 * 1)
+        Return dezwert1 * 16 + dezwert2
     End Function
     ''' <summary>
     ''' Splits dezwert into byte_1 (high byte) and byte_2 (low byte). For example, 2048 gives byte_1

@@ -185,13 +185,13 @@ Module Interfacemodul
                     zeit_timer_start = System.DateTime.Now.Ticks
                     ' One tick is 100 ns. With echozeit = 3 the limit is 3 * 10,000,000 =
                     ' 30,000,000 ticks, which is 3 s.
-                    zeit_timer_echo_max = Convert.ToUInt64(10000000 * echozeit)
+                    zeit_timer_echo_max = 10000000 * echozeit
 
                     ' This is a busy wait with no sleep. It ends on the first received byte, on
                     ' the time limit, or after 50,000,000 passes, whichever comes first.
                     While Serial_Comport.BytesToRead < 1 And i_echo < 50000000 And zeit_timer_echo <= zeit_timer_echo_max
 
-                        i_echo = Convert.ToUInt64(i_echo + 1)
+                        i_echo = i_echo + 1
                         zeit_timer_now = System.DateTime.Now.Ticks
                         zeit_timer_echo = zeit_timer_now - zeit_timer_start
                         periode_time_echo_public = zeit_timer_echo / (10 ^ 7)
@@ -250,11 +250,11 @@ Module Interfacemodul
 
             zeit_timer_start = System.DateTime.Now.Ticks
             ' The receive routine treats antwortzeit as an inactivity limit, not a total limit.
-            zeit_timer_antwort_max = Convert.ToUInt64(10000000 * antwortzeit)
+            zeit_timer_antwort_max = 10000000 * antwortzeit
 
             While Serial_Comport.BytesToRead < number_of_receiving_bytes And i_antwort < 70000000 And zeit_timer_antwort <= zeit_timer_antwort_max
 
-                i_antwort = Convert.ToUInt64(i_antwort + 1)
+                i_antwort = i_antwort + 1
 
                 ' With 100 ms per pass, the 70,000,000-pass cap does not limit the wait in
                 ' practice. Time and cancel are what end it.
@@ -287,10 +287,10 @@ Module Interfacemodul
 
                 antwort_i = i_antwort
 
-                Debug.WriteLine("i " & CStr(i_antwort))
-                Debug.WriteLine("periode_time_antwort " & CStr(zeit_timer_antwort))
-                Debug.WriteLine("periode_time_antwort : " & CStr(zeit_timer_antwort))
-                Debug.WriteLine(" bytes_empfangen " & CStr(anzahl_empfangen))
+                Debug.WriteLine("i " & i_antwort)
+                Debug.WriteLine("periode_time_antwort " & zeit_timer_antwort)
+                Debug.WriteLine("periode_time_antwort : " & zeit_timer_antwort)
+                Debug.WriteLine(" bytes_empfangen " & anzahl_empfangen)
                 Debug.WriteLine(" ")
 
                 Anzahl_schon_empfangen = anzahl_empfangen
@@ -300,7 +300,7 @@ Module Interfacemodul
 
             Dim anzahl_bytes_empfangen As Integer = Serial_Comport.BytesToRead
 
-            Daten_Antwort = "  periode_time_antwort: " & CStr(zeit_timer_antwort) & "  timer_now: " & CStr(zeit_timer_now) & "  timer_start: " & CStr(zeit_timer_start) & "  Serial_Comport.BytesToRead: " & CStr(anzahl_bytes_empfangen) & "bytes_empfangen: " & CStr(anzahl_empfangen)
+            Daten_Antwort = "  periode_time_antwort: " & zeit_timer_antwort & "  timer_now: " & zeit_timer_now & "  timer_start: " & zeit_timer_start & "  Serial_Comport.BytesToRead: " & anzahl_bytes_empfangen & "bytes_empfangen: " & anzahl_empfangen
 
             Debug.WriteLine(Daten_Antwort)
             Debug.WriteLine(" ")
@@ -423,11 +423,11 @@ ende:
                 Dim zeit_timer_echo_max As ULong = 0
 
                 zeit_timer_start = System.DateTime.Now.Ticks
-                zeit_timer_echo_max = Convert.ToUInt64(10000000 * echozeit)
+                zeit_timer_echo_max = 10000000 * echozeit
 
                 While Serial_Comport.BytesToRead < 1 And i_echo < 50000000 And zeit_timer_echo <= zeit_timer_echo_max
 
-                    i_echo = Convert.ToUInt64(i_echo + 1)
+                    i_echo = i_echo + 1
                     zeit_timer_now = System.DateTime.Now.Ticks
                     zeit_timer_echo = zeit_timer_now - zeit_timer_start
                     periode_time_echo_public = zeit_timer_echo / (10 ^ 7)
@@ -480,14 +480,14 @@ ende:
             Dim zeit_timer_antwort_max As ULong
 
             zeit_timer_start = System.DateTime.Now.Ticks
-            zeit_timer_antwort_max = Convert.ToUInt64(10000000 * antwortzeit)
+            zeit_timer_antwort_max = 10000000 * antwortzeit
 
             ' A 60 ms pause is taken before polling starts, and the loop then polls every 5 ms.
             Thread.Sleep(60)
 
             While Serial_Comport.BytesToRead < number_of_receiving_bytes And i_antwort < 70000000 And zeit_timer_antwort <= zeit_timer_antwort_max
 
-                i_antwort = Convert.ToUInt64(i_antwort + 1)
+                i_antwort = i_antwort + 1
 
                 anzahl_empfangen = Serial_Comport.BytesToRead
                 anzahl_bytes12 = anzahl_empfangen - anzahl_schon_empfangen_vorher
@@ -521,7 +521,7 @@ ende:
 
             Dim anzahl_bytes_empfangen As Integer = Serial_Comport.BytesToRead
 
-            Daten_Antwort = "  periode_time_antwort: " & CStr(zeit_timer_antwort) & "  timer_now: " & CStr(zeit_timer_now) & "  timer_start: " & CStr(zeit_timer_start) & "  Serial_Comport.BytesToRead: " & CStr(anzahl_bytes_empfangen) & "bytes_empfangen: " & CStr(anzahl_empfangen)
+            Daten_Antwort = "  periode_time_antwort: " & zeit_timer_antwort & "  timer_now: " & zeit_timer_now & "  timer_start: " & zeit_timer_start & "  Serial_Comport.BytesToRead: " & anzahl_bytes_empfangen & "bytes_empfangen: " & anzahl_empfangen
 
             Debug.WriteLine(Daten_Antwort)
             Debug.WriteLine(" ")
@@ -539,7 +539,7 @@ ende:
                         Communication_protocoll &= ";" & vbNewLine & DateTime.Now.ToString("mm:ss:fff") & " " & "Receive:  "
 
                         While (y < number_of_receiving_bytes)
-                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y)).ToString())
+                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y)))
                             y = y + 1
                         End While
 
@@ -552,10 +552,10 @@ ende:
                     If number_of_receiving_bytes > 4 Then
                         While (y < number_of_receiving_bytes)
                             Communication_protocoll &= ";" & vbNewLine & DateTime.Now.ToString("mm:ss:fff") & " " & "Receive:  "
-                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 0)).ToString())
-                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 1)).ToString())
-                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 2)).ToString())
-                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 3)).ToString())
+                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 0)))
+                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 1)))
+                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 2)))
+                            Communication_protocoll &= "; " & CYMERO.Functions.zweistellig_anzeigen(Hex(read_bytes(y + 3)))
                             y = y + 4
                         End While
                     End If
