@@ -489,7 +489,6 @@ Module Functions_datalogger_auswertung
                                                  ByRef daten_bytes_settings_datalogger_() As Byte) As String
 
         Dim i As Integer
-        Dim j As Integer
         Dim st As IO.StreamReader
         Dim fs As IO.FileStream
         Dim x As String
@@ -601,7 +600,6 @@ Module Functions_datalogger_auswertung
                                                  ByRef daten_bytes_settings_() As Byte) As String
 
         Dim i As Integer
-        Dim j As Integer
         Dim st As IO.StreamReader
         Dim fs As IO.FileStream
         Dim x As String
@@ -682,7 +680,6 @@ Module Functions_datalogger_auswertung
                                                       ByRef daten_bytes_settings_() As Byte) As String
 
         Dim i As Integer = 1
-        Dim j As Integer
         Dim st As IO.StreamReader
         Dim fs As IO.FileStream
         Dim x As String
@@ -726,7 +723,6 @@ Module Functions_datalogger_auswertung
                                               ByRef battery_name() As String) As String
 
         Dim i As Integer
-        Dim j As Integer
         Dim st As IO.StreamReader
         Dim fs As IO.FileStream
         Dim x As String

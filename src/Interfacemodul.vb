@@ -166,10 +166,6 @@ Module Interfacemodul
 
                 If with_echo Then
 
-                    Dim a As Integer = 0
-                    Dim b As Integer = 0
-                    Dim c As Integer = 0
-
                     If puffer2(0) = puffer3(0) Then
                         puffer3(0) = 0
                     End If
@@ -237,13 +233,10 @@ Module Interfacemodul
             End While
             '--------------------------------------------Antwort------------------------------------------
             '--------------------------------------------Empfangsroutine
-            Dim number_message As Integer = 0
-
             Dim anzahl_empfangen As Integer = 0
             Dim anzahl_schon_empfangen_vorher As Integer = 0
             Dim anzahl_bytes12 As Integer
 
-            Dim puffer(20001) As Byte
             Dim i_antwort As ULong = 0
             Dim zeit_timer_antwort As ULong
             Dim zeit_timer_antwort_max As ULong
@@ -406,10 +399,6 @@ ende:
 
             If with_echo Then
 
-                Dim a As Integer = 0
-                Dim b As Integer = 0
-                Dim c As Integer = 0
-
                 If puffer2(0) = puffer3(0) Then
                     puffer3(0) = 0
                 End If
@@ -469,12 +458,10 @@ ende:
 
             '--------------------------------------------Antwort------------------------------------------
             '--------------------------------------------Empfangsroutine
-            Dim number_message As Integer = 0
             Dim anzahl_empfangen As Integer = 0
             Dim anzahl_schon_empfangen_vorher As Integer = 0
             Dim anzahl_bytes12 As Integer
 
-            Dim puffer(20001) As Byte
             Dim i_antwort As ULong = 0
             Dim zeit_timer_antwort As ULong
             Dim zeit_timer_antwort_max As ULong

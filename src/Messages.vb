@@ -19,10 +19,6 @@ Module Messages
     ''' <returns></returns>
     ''' <remarks></remarks>
     Function Message_function_2(ByVal message_number As Integer, ByVal Errorcode_text As String, ByRef b As Integer) As Integer
-        ' Kept aside so the return value is always the code that came in, whether or not a box was
-        ' shown.
-        Dim a = message_number
-
         'Controller type check
         If message_number = 0 Then ' test if message is defined
 
@@ -195,7 +191,7 @@ Module Messages
 
         ' Callers compare this against their own codes, so it must stay the input value. Zero, and
         ' every code ending in 0 up to 70, means nothing was shown.
-        Return (a)
+        Return message_number
     End Function
 
     ''' <summary>
@@ -244,7 +240,6 @@ Module Messages
     Function Message_function(ByVal message_number As Integer, ByVal Errorcode_text As String, ByRef b As Integer) As Integer
         'small help function which translates the message number to a message for the user
         'every function which calls this function gets back the message number and can use it
-        Dim a = message_number
         'test if the message text is not defined with an error
         If message_number <> 0 And
                 message_number <> 10 And
@@ -336,7 +331,7 @@ Module Messages
 
         ' Returned unchanged, as in Message_function_2, so the caller's own checks on the code
         ' still hold after the boxes are closed.
-        Return (a)
+        Return message_number
     End Function
 
 

@@ -6,13 +6,11 @@ Module Print
     ''' the moment of the call. Every Bilder_laden picture that is reached must already be loaded,
     ''' because DrawImage throws on Nothing.
     ''' </summary>
-    Function print_function(ByRef bb As Graphics, ByRef dd As Rectangle)
+    Function print_function(ByRef g As Graphics, ByRef dd As Rectangle)
         ' The fonts are bold Arial sized in world units, so text scales together with the lines
         ' and pictures under any transform set on g.
-        Dim Times_New_Roman_10 As New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.World)
         Dim Times_New_Roman_15 As New Font("Arial", 15, FontStyle.Bold, GraphicsUnit.World)
         Dim Times_New_Roman_20 As New Font("Arial", 20, FontStyle.Bold, GraphicsUnit.World)
-        Dim g As Graphics = bb
         Dim k As Integer
         Dim z As Integer
         Dim i As Integer
@@ -21,12 +19,7 @@ Module Print
         Dim n As Integer
         Dim lvd_reihe As Integer
         Dim level_reihe As Integer
-        Dim a As New Drawing.Pen(Color.Blue, 1)
-        Dim SB As New SolidBrush(Color.Blue)
         Dim dick As New Pen(Color.Black, 3)
-        Dim dick2 As New Pen(Color.Blue, 3)
-        Dim pen_rot As Pen
-        Dim pen_blau As New Pen(Color.Blue, 3)
 
         ' The frame is 750 by 1000 with its top-left corner at (40, 40), so it reaches (790,
         ' 1040). space puts the header divider at y = 90.
@@ -55,8 +48,6 @@ Module Print
         g.DrawLine(dick, x_startnullpunkt, y_startnullpunkt + y_seitelaenge, x_startnullpunkt + x_seitelaenge, y_startnullpunkt + y_seitelaenge)
         ' Header divider at y = y_startnullpunkt + space = 90.
         g.DrawLine(dick, x_startnullpunkt, y_startnullpunkt + space, x_startnullpunkt + x_seitelaenge, y_startnullpunkt + space)
-        pen_rot = pen_blau
-        pen_blau = dick2
 
         ' Labels start at x = 45 and their values at x = 160. DrawString at a point does not wrap,
         ' so long text can run past the right edge of the frame at x = 790.
@@ -920,9 +911,7 @@ Module Print
 
 
         End If
-        ' pen_rot holds the first pen_blau, and pen_blau now holds dick2.
-        Times_New_Roman_10.Dispose() : Times_New_Roman_15.Dispose() : Times_New_Roman_20.Dispose()
-        a.Dispose() : SB.Dispose() : dick.Dispose() : dick2.Dispose() : pen_rot.Dispose()
+        Times_New_Roman_15.Dispose() : Times_New_Roman_20.Dispose() : dick.Dispose()
     End Function
 
 End Module
