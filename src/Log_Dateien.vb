@@ -76,13 +76,13 @@ Module Log_Dateien
 
     End Function
 
-    Public Function zeilen_umbruch_protocol(ByVal a As String, ByVal ab() As String, ByVal abc As String, ByRef rr As Integer)
-        ' One line of ab per ";"-separated entry of a, at most 100; rr gets the number of lines.
-        rr = 0
-        For Each eintrag As String In Split(a, ";")
-            If eintrag <> "" And rr < 100 Then
-                ab(rr) = eintrag
-                rr = rr + 1
+    Public Function zeilen_umbruch_protocol(ByVal protocol_text As String, ByVal zeilen() As String, ByVal docpath As String, ByRef zeilen_anzahl As Integer)
+        ' One line of zeilen per ";"-separated entry of protocol_text, at most 100; zeilen_anzahl gets the number of lines.
+        zeilen_anzahl = 0
+        For Each eintrag As String In Split(protocol_text, ";")
+            If eintrag <> "" And zeilen_anzahl < 100 Then
+                zeilen(zeilen_anzahl) = eintrag
+                zeilen_anzahl = zeilen_anzahl + 1
             End If
         Next
     End Function

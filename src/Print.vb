@@ -6,11 +6,11 @@ Module Print
     ''' the moment of the call. Every Bilder_laden picture that is reached must already be loaded,
     ''' because DrawImage throws on Nothing.
     ''' </summary>
-    Function print_function(ByRef g As Graphics, ByRef dd As Rectangle)
+    Function print_function(ByRef g As Graphics, ByRef margin_bounds As Rectangle)
         ' The fonts are bold Arial sized in world units, so text scales together with the lines
         ' and pictures under any transform set on g.
-        Dim Times_New_Roman_15 As New Font("Arial", 15, FontStyle.Bold, GraphicsUnit.World)
-        Dim Times_New_Roman_20 As New Font("Arial", 20, FontStyle.Bold, GraphicsUnit.World)
+        Dim Arial_15 As New Font("Arial", 15, FontStyle.Bold, GraphicsUnit.World)
+        Dim Arial_20 As New Font("Arial", 20, FontStyle.Bold, GraphicsUnit.World)
         Dim k As Integer
         Dim z As Integer
         Dim i As Integer
@@ -29,16 +29,16 @@ Module Print
         Dim y_seitelaenge As Integer = 1000
         Dim space As Integer = 50
         ' Header texts sit at y = 55, between the frame top at 40 and the divider at 90.
-        g.DrawString("CIS Control Unit", Times_New_Roman_20, Brushes.Black, 320, 55)
+        g.DrawString("CIS Control Unit", Arial_20, Brushes.Black, 320, 55)
         ' Convert.ToString formats the date with the current culture, so the date text follows the
         ' machine's regional settings.
-        g.DrawString(Convert.ToString(Date.Now), Times_New_Roman_20, Brushes.Black, 50, 55)
-        g.DrawString(" ", Times_New_Roman_15, Brushes.Black, 50, 85)
-        g.DrawString(" ", Times_New_Roman_15, Brushes.Black, 500, 85)
-        g.DrawString(" ", Times_New_Roman_15, Brushes.Black, 50, 1100)
+        g.DrawString(Convert.ToString(Date.Now), Arial_20, Brushes.Black, 50, 55)
+        g.DrawString(" ", Arial_15, Brushes.Black, 50, 85)
+        g.DrawString(" ", Arial_15, Brushes.Black, 500, 85)
+        g.DrawString(" ", Arial_15, Brushes.Black, 50, 1100)
         ' Footer texts at y = 1000 lie inside the frame, whose bottom edge is at y = 1040.
-        g.DrawString("Printed by CYMERO", Times_New_Roman_20, Brushes.Black, 50, 1000)
-        g.DrawString("www.ixsara.com", Times_New_Roman_20, Brushes.Black, 600, 1000)
+        g.DrawString("Printed by CYMERO", Arial_20, Brushes.Black, 50, 1000)
+        g.DrawString("www.ixsara.com", Arial_20, Brushes.Black, 600, 1000)
 
         ' The four sides are drawn in the order left, top, right, bottom, all with the 3-unit
         ' black pen.
@@ -51,15 +51,15 @@ Module Print
 
         ' Labels start at x = 45 and their values at x = 160. DrawString at a point does not wrap,
         ' so long text can run past the right edge of the frame at x = 790.
-        g.DrawString("System:", Times_New_Roman_20, Brushes.Black, 45, 100)
-        g.DrawString(Variablendefinition.System_customer_print_text, Times_New_Roman_20, Brushes.Black, 160, 100)
+        g.DrawString("System:", Arial_20, Brushes.Black, 45, 100)
+        g.DrawString(Variablendefinition.System_customer_print_text, Arial_20, Brushes.Black, 160, 100)
 
-        g.DrawString("Controller:", Times_New_Roman_15, Brushes.Black, 45, 800)
-        g.DrawString(Variablendefinition.System_controller_print_text, Times_New_Roman_15, Brushes.Black, 160, 800)
-        g.DrawString("Comments:", Times_New_Roman_15, Brushes.Black, 45, 850)
-        g.DrawString(Variablendefinition.System_comments_print_text, Times_New_Roman_15, Brushes.Black, 160, 850)
+        g.DrawString("Controller:", Arial_15, Brushes.Black, 45, 800)
+        g.DrawString(Variablendefinition.System_controller_print_text, Arial_15, Brushes.Black, 160, 800)
+        g.DrawString("Comments:", Arial_15, Brushes.Black, 45, 850)
+        g.DrawString(Variablendefinition.System_comments_print_text, Arial_15, Brushes.Black, 160, 850)
         ' The second comment line is drawn 40 units below the first, at y = 890.
-        g.DrawString(Variablendefinition.System_comments_print_text_2, Times_New_Roman_15, Brushes.Black, 160, 890)
+        g.DrawString(Variablendefinition.System_comments_print_text_2, Arial_15, Brushes.Black, 160, 890)
         ' The logo's top-left corner is at (660, 48), just inside the frame top at 40. It is drawn
         ' at its own size.
         g.DrawImage(Bilder_laden.ixsara_logo_orange_picture, New Point(660, 48))
@@ -911,7 +911,7 @@ Module Print
 
 
         End If
-        Times_New_Roman_15.Dispose() : Times_New_Roman_20.Dispose() : dick.Dispose()
+        Arial_15.Dispose() : Arial_20.Dispose() : dick.Dispose()
     End Function
 
 End Module
