@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Maps numeric condition codes to message boxes for the user. Codes are grouped by tens, one group
 ''' per operation, and every function hands the code back unchanged so the caller can keep branching
